@@ -1,0 +1,16 @@
+Imports ElraVan.FolderMonitor
+Namespace Global.ElraVan
+    Public Class LogHelper ' MON-1
+        ''' <summary>
+        ''' When wrapInQuotes is set, C:\a b becomes "C:\a b". Quotes inside the path are left as
+        ''' is.
+        ''' </summary>
+        Public Shared Function OptionallyQuotePath(path As String, wrapInQuotes As Boolean) As String ' MON-1
+            If wrapInQuotes Then
+                Return """" & path & """"
+            Else
+                Return path
+            End If
+        End Function
+    End Class
+End Namespace

@@ -484,6 +484,21 @@ Public Class frmMain
         End Try
     End Sub
 
+    Private Sub mnuMonitorsDeactivate_Click(sender As Object, e As EventArgs) Handles mnuMonitorsDeactivate.Click
+        Try
+            Dim lSelected = GetSelectedMonitor()
+            If lSelected Is Nothing = True Then
+                Exit Sub
+            End If
+
+            lSelected.Deactivate()
+        Catch ex As Exception
+            MessageBox.Show($"{Me.GetType().FullName}.{MethodBase.GetCurrentMethod().Name}: {ex.Message}")
+        Finally
+            SyncMonitors()
+        End Try
+    End Sub
+
 
     Private Sub mnuMonitorsRefresh_Click(sender As Object, e As EventArgs) Handles mnuMonitorsRefresh.Click
         Try

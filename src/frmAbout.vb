@@ -5,7 +5,7 @@ Public Class frmAbout
 
     Public Sub New(ByVal pOwner As Form)
         InitializeComponent()
-        Me.Owner = pOwner
+        Me.Icon = pOwner.Icon
         Me.Text = $"About {Application.ProductName}"
         Me.lblProduct.Text = $"{Application.ProductName} V{Application.ProductVersion}"
     End Sub

@@ -1,0 +1,33 @@
+''' <summary>
+''' Jobs 4 and 9: the log window's Open, Close and sort, and Display last event.
+''' </summary>
+Public Class LogWindowTests
+    <Fact>
+    Public Sub OpenShowsTheEventsFolderCloseClearsAndHidesAndAColumnClickSorts()
+        Dim program As New Program("VisibleNotificationType=""LogWindow"" SoundType=""SoundTypeNoSound"" StopScreensaver=""False""")
+        Dim window = program.LogWindow
+        Dim rows = window.lvwNotifications.Items
+        File.WriteAllText(Path.Combine(program.Watched, "b.txt"), "b")
+        File.WriteAllText(Path.Combine(program.Watched, "a.txt"), "a")
+        Assert.True(Pump(Function() rows.Count = 2))
+
+        Dim sortClick = GetType(ListView).GetMethod("OnColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        sortClick.Invoke(window.lvwNotifications, {New ColumnClickEventArgs(2)})
+        Assert.Equal({"a.txt", "b.txt"}, rows.Cast(Of ListViewItem).Select(Function(x) x.SubItems(2).Text))
+        sortClick.Invoke(window.lvwNotifications, {New ColumnClickEventArgs(2)})
+        Assert.Equal({"b.txt", "a.txt"}, rows.Cast(Of ListViewItem).Select(Function(x) x.SubItems(2).Text))
+
+        rows(0).Selected = True
+        window.mnuEventOpen.PerformClick()
+        Assert.True(Pump(Function() OpenedPaths().Contains(program.Watched)))
+
+        window.cmdClose.PerformClick()
+        Assert.Empty(rows)
+        Assert.False(window.Visible)
+
+        program.Form.mnuSysTrayDisplayLastEvent.PerformClick()
+        Assert.True(window.Visible)
+        Assert.Equal("a.txt", rows.Cast(Of ListViewItem).Single().SubItems(2).Text)
+        program.Close()
+    End Sub
+End Class

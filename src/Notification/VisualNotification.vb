@@ -16,7 +16,7 @@ Namespace Notification
         Public Sub New(settings As Settings, logger As ILogger, cancelScreensaver As ICancelScreensaver)
             _settings = settings
             _form = New frmDisplayNotification(settings, logger, cancelScreensaver)
-            _form.CreateControl()
+            ' Reading Handle creates the window handle, which Invoke needs.
             Dim handle As IntPtr = _form.Handle
         End Sub
 

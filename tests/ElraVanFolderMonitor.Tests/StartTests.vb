@@ -11,9 +11,8 @@ Public Class StartTests
 
     Private Shared Function XdoTool(arguments As String) As String
         Using tool = Run("xdotool", arguments)
-            Dim output = tool.StandardOutput.ReadToEnd()
-            tool.WaitForExit()
-            Return output.Trim()
+            If Not tool.WaitForExit(20000) Then tool.Kill()
+            Return tool.StandardOutput.ReadToEnd().Trim()
         End Using
     End Function
 

@@ -14,6 +14,7 @@ Public Class VersionCheck
     Private Const CMonthlyVersionCheck As String = "MonthlyVersionCheck"
     Private Const CLastVersionCheck As String = "LastVersionCheck"
     Private Const CDateFormat As String = "yyyy-MM-dd"
+    Private Shared ReadOnly VersionCheckUrl As String = ConfigurationManager.AppSettings("VersionCheckUrl")
 
     Public Function GetMonthlyVersionCheck(ByVal pDefault As Boolean) As Boolean
         Return CBool(RegUtilities.GetKeyValue(CRegistryKey, CMonthlyVersionCheck, pDefault.ToString))
@@ -27,16 +28,12 @@ Public Class VersionCheck
     ''' Tells the user whether a newer version is out, or that the address could not be read.
     ''' </summary>
     Public Sub CheckNewVersion()
-        Dim lUrl As String = ConfigurationManager.AppSettings("VersionCheckUrl")
         Try
-            Dim lLatest As Version = GetLatestVersion(lUrl)
-            If lLatest > RunningVersion() Then
-                MsgBox($"Version {lLatest} is available; this is version {RunningVersion()}.")
-            Else
+            If Not TellOfNewerVersion(GetLatestVersion()) Then
                 MsgBox($"Version {RunningVersion()} is up to date.")
             End If
         Catch ex As Exception
-            MsgBox($"Unable to read the latest version from {lUrl}: {ex.Message}")
+            MsgBox($"Unable to read the latest version from {VersionCheckUrl}: {ex.Message}")
         End Try
     End Sub
 
@@ -50,18 +47,25 @@ Public Class VersionCheck
             Dim lLastCheck As Date
             If Date.TryParseExact(RegUtilities.GetKeyValue(CRegistryKey, CLastVersionCheck, String.Empty), CDateFormat, CultureInfo.InvariantCulture, DateTimeStyles.None, lLastCheck) AndAlso lLastCheck.AddMonths(1) > Today Then Return
 
-            Dim lLatest As Version = GetLatestVersion(ConfigurationManager.AppSettings("VersionCheckUrl"))
+            Dim lLatest As Version = GetLatestVersion()
             RegUtilities.SetKeyValue(CRegistryKey, CLastVersionCheck, Today.ToString(CDateFormat, CultureInfo.InvariantCulture))
-            If lLatest > RunningVersion() Then
-                MsgBox($"Version {lLatest} is available; this is version {RunningVersion()}.")
-            End If
+            TellOfNewerVersion(lLatest)
         Catch ex As Exception
         End Try
     End Sub
 
-    Private Shared Function GetLatestVersion(ByVal pUrl As String) As Version
+    ''' <summary>
+    ''' Tells the user of a newer version; False when the running one is up to date.
+    ''' </summary>
+    Private Shared Function TellOfNewerVersion(ByVal pLatest As Version) As Boolean
+        If pLatest <= RunningVersion() Then Return False
+        MsgBox($"Version {pLatest} is available; this is version {RunningVersion()}.")
+        Return True
+    End Function
+
+    Private Shared Function GetLatestVersion() As Version
         Using lClient As New WebClient
-            Return Version.Parse(lClient.DownloadString(pUrl).Trim())
+            Return Version.Parse(lClient.DownloadString(VersionCheckUrl).Trim())
         End Using
     End Function
 

@@ -5,7 +5,7 @@
 Public Class BackgroundTests
     <Fact>
     Public Sub AMonitorFollowsItsFolderGoingAndComingBack()
-        Dim program As New Program("VisibleNotificationType=""NoVisibleNotification"" SoundType=""SoundTypeNoSound"" StopScreensaver=""False""")
+        Dim program As New Program(Quiet)
         Dim monitor = program.Monitors.Single()
         Directory.Move(program.Watched, program.Watched & ".away")
         Assert.True(Pump(Function() Not monitor.IsActive, 15))

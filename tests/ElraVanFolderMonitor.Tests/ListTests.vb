@@ -4,8 +4,6 @@ Imports System.Reflection
 ''' Jobs 10, 12 and 13: adding monitors, their options and the list menu, each change saved.
 ''' </summary>
 Public Class ListTests
-    Private Const Quiet As String = "VisibleNotificationType=""NoVisibleNotification"" SoundType=""SoundTypeNoSound"" StopScreensaver=""False"""
-
     ''' <summary>
     ''' Types a path into the path prompt and confirms it.
     ''' </summary>
@@ -101,12 +99,11 @@ Public Class ListTests
         program.Form.mnuMonitorsOpen.PerformClick()
         Assert.True(Pump(Function() OpenedPaths().Contains(program.Watched)))
 
-        Dim sortClick = GetType(ListView).GetMethod("OnColumnClick", BindingFlags.NonPublic Or BindingFlags.Instance)
         Dim byPath = {program.Watched, other}.OrderBy(Function(x) x, StringComparer.CurrentCulture).ToArray()
         ' The remembered column starts at 0, so the first click there sorts descending.
-        sortClick.Invoke(program.Form.lvwMonitors, {New ColumnClickEventArgs(0)})
+        ClickColumn(program.Form.lvwMonitors, 0)
         Assert.Equal(byPath.Reverse(), ListedPaths(program))
-        sortClick.Invoke(program.Form.lvwMonitors, {New ColumnClickEventArgs(0)})
+        ClickColumn(program.Form.lvwMonitors, 0)
         Assert.Equal(byPath, ListedPaths(program))
 
         program.SelectWatched()

@@ -11,10 +11,9 @@ Public Class LogWindowTests
         File.WriteAllText(Path.Combine(program.Watched, "a.txt"), "a")
         Assert.True(Pump(Function() rows.Count = 2))
 
-        Dim sortClick = GetType(ListView).GetMethod("OnColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        sortClick.Invoke(window.lvwNotifications, {New ColumnClickEventArgs(2)})
+        ClickColumn(window.lvwNotifications, 2)
         Assert.Equal({"a.txt", "b.txt"}, rows.Cast(Of ListViewItem).Select(Function(x) x.SubItems(2).Text))
-        sortClick.Invoke(window.lvwNotifications, {New ColumnClickEventArgs(2)})
+        ClickColumn(window.lvwNotifications, 2)
         Assert.Equal({"b.txt", "a.txt"}, rows.Cast(Of ListViewItem).Select(Function(x) x.SubItems(2).Text))
 
         rows(0).Selected = True

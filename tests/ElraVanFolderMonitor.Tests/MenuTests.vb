@@ -4,8 +4,6 @@ Imports ElraVan.Common
 ''' Jobs 2, 11, 15, 16 and 19: the about box, Options, run at logon, the log file and the main window.
 ''' </summary>
 Public Class MenuTests
-    Private Const Quiet As String = "VisibleNotificationType=""NoVisibleNotification"" SoundType=""SoundTypeNoSound"" StopScreensaver=""False"""
-
     <Fact>
     Public Sub AboutListsTheUsageAndTheActiveConfigAndLogFiles()
         Dim program As New Program(Quiet)

@@ -81,7 +81,7 @@ Public Class NotifierTests
     <Fact>
     Public Sub AMonitorsCommandRunsWithItsArgumentsAfterItsDelay()
         Dim marker = Path.Combine(NewFolder(), "ran")
-        Dim program As New Program("VisibleNotificationType=""NoVisibleNotification"" SoundType=""SoundTypeNoSound"" StopScreensaver=""False""",
+        Dim program As New Program(Quiet,
                                    $"Command=""touch"" Argument=""{marker}"" CommandDelay=""2"" UseShellExecute=""False""")
         File.WriteAllText(Path.Combine(program.Watched, "a.txt"), "a")
         Assert.False(Pump(Function() File.Exists(marker), 1))
@@ -91,7 +91,7 @@ Public Class NotifierTests
 
     <Fact>
     Public Sub ACommandThatCannotStartIsLogged()
-        Dim program As New Program("VisibleNotificationType=""NoVisibleNotification"" SoundType=""SoundTypeNoSound"" StopScreensaver=""False""",
+        Dim program As New Program(Quiet,
                                    "Command=""/nowhere/missing-command"" UseShellExecute=""False""")
         File.WriteAllText(Path.Combine(program.Watched, "a.txt"), "a")
         Pump(Function() False, 1)

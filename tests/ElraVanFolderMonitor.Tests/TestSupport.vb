@@ -9,6 +9,8 @@ Imports ElraVan.FolderMonitor.Notification
 ''' xdg-open stand-in on PATH with the paths it was asked to open, and Main as StartApp sets it up.
 ''' </summary>
 Friend Module TestSupport
+    ' Settings under which an event only reaches the log file and the command.
+    Public Const Quiet As String = "VisibleNotificationType=""NoVisibleNotification"" SoundType=""SoundTypeNoSound"" StopScreensaver=""False"""
     Private ReadOnly OpenLog As String = Path.Combine(Path.GetTempPath(), $"xdg-open-{Process.GetCurrentProcess().Id}.log")
 
     Sub New()
@@ -70,6 +72,10 @@ Friend Module TestSupport
         End Using
         Return seen
     End Function
+
+    Sub ClickColumn(list As ListView, column As Integer)
+        GetType(ListView).GetMethod("OnColumnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(list, {New ColumnClickEventArgs(column)})
+    End Sub
 
     Function OpenedPaths() As String()
         Return If(File.Exists(OpenLog), File.ReadAllLines(OpenLog), New String() {})

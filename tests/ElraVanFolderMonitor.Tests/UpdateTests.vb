@@ -36,7 +36,7 @@ Public Class UpdateTests
 
     <Fact>
     Public Sub CheckForUpdatesNowSaysWhetherANewerVersionIsOut()
-        Dim program As New Program("VisibleNotificationType=""NoVisibleNotification"" SoundType=""SoundTypeNoSound"" StopScreensaver=""False""")
+        Dim program As New Program(Quiet)
         Dim running = GetType(frmMain).Assembly.GetName().Version
         _latest = "99.0"
         Assert.Equal({$"Version 99.0 is available; this is version {running}."}, Answer(Sub() program.Form.mnuSysTrayCheckForUpdatesNow.PerformClick()))
@@ -49,7 +49,7 @@ Public Class UpdateTests
 
     <Fact>
     Public Sub TheMonthlyCheckIsKeptAndSpeaksOfANewerVersionOnceAMonth()
-        Dim program As New Program("VisibleNotificationType=""NoVisibleNotification"" SoundType=""SoundTypeNoSound"" StopScreensaver=""False""")
+        Dim program As New Program(Quiet)
         _latest = "99.0"
         Dim check As New VersionCheck
         Assert.Empty(Answer(AddressOf check.ScheduleCheckNewVersion))

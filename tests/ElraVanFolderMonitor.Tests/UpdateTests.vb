@@ -22,6 +22,9 @@ Public Class UpdateTests
                              Dim body = Text.Encoding.ASCII.GetBytes(_latest)
                              context.Response.OutputStream.Write(body, 0, body.Length)
                              context.Response.Close()
+                         Catch ex As ObjectDisposedException
+                             ' Closed: under Mono, IsListening stays True after Close.
+                             Exit While
                          Catch ex As Exception
                          End Try
                      End While

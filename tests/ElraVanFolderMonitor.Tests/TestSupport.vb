@@ -6,7 +6,8 @@ Imports ElraVan.FolderMonitor.Notification
 
 ''' <summary>
 ''' What the tests share: a message pump, answers to the modal dialogs that the program opens, the
-''' xdg-open stand-in on PATH with the paths it was asked to open, and Main as StartApp sets it up.
+''' xdg-open stand-in on PATH with the paths it was asked to open, the sound card stand-in, and Main as
+''' StartApp sets it up.
 ''' </summary>
 Friend Module TestSupport
     ' Settings under which an event only reaches the log file and the command.
@@ -20,6 +21,7 @@ Friend Module TestSupport
         End While
         Environment.SetEnvironmentVariable("PATH", Path.Combine(folder.FullName, "stubs") & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
         Environment.SetEnvironmentVariable("XDG_OPEN_LOG", OpenLog)
+        Environment.SetEnvironmentVariable("ALSA_CONFIG_PATH", Path.Combine(folder.FullName, "stubs", "asound.conf"))
         ' Each program's background check holds a pool thread for up to 10 seconds after it closed.
         ThreadPool.SetMinThreads(64, 64)
     End Sub

@@ -46,9 +46,11 @@ Public Class SoundNotification
     End Sub
 
     Public Shared Sub PlayCustomSound(pCustomSound As String)
-        ' The path comes straight from settings. When this is called from DisplayEvent, a failure
-        ' to play is caught and logged there.
-        My.Computer.Audio.Play(pCustomSound)
+        ' The path comes straight from settings. The file is loaded here, so that a failure to read
+        ' it reaches the caller (DisplayEvent logs it), and then plays in the background.
+        Dim lPlayer As New System.Media.SoundPlayer(pCustomSound)
+        lPlayer.Load()
+        lPlayer.Play()
     End Sub
 End Class
 End Namespace

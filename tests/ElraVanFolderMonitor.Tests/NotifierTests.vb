@@ -59,7 +59,20 @@ Public Class NotifierTests
     End Sub
 
     <Fact>
-    Public Sub TheOptionsTestButtonPlaysTheChosenSoundAndAsksForAFileWhenThereIsNone()
+    Public Sub AMissingCustomSoundIsLoggedAndLaterEventsAreStillLogged()
+        Dim missing = Path.Combine(NewFolder(), "missing.wav")
+        Dim program As New Program($"VisibleNotificationType=""NoVisibleNotification"" SoundType=""SoundTypeCustomSound"" CustomSound=""{missing}"" StopScreensaver=""False""")
+        File.WriteAllText(Path.Combine(program.Watched, "a.txt"), "a")
+        Pump(Function() False, 2)
+        File.WriteAllText(Path.Combine(program.Watched, "b.txt"), "b")
+        Pump(Function() False, 2)
+        Dim log = program.Close()
+        Assert.Contains($"SoundNotification.DisplayEvent: Could not find file ""{missing}""", log)
+        Assert.Contains("b.txt", log)
+    End Sub
+
+    <Fact>
+    Public Sub TheOptionsTestButtonPlaysTheChosenSoundAsksForAFileWhenThereIsNoneAndShowsAMissingOne()
         Dim sound As New WavPipe
         Dim program As New Program("VisibleNotificationType=""LogWindow"" SoundType=""SoundTypeNoSound"" StopScreensaver=""False""")
         Dim messages = Answer(Sub() program.Form.mnuSysTrayOptions.PerformClick(),
@@ -69,11 +82,13 @@ Public Class NotifierTests
                                   options.TabControl1.SelectedTab = options.TabPage3
                                   options.rbtCustomSound.Checked = True
                                   options.cmdTest.PerformClick()
+                                  options.txtCustomSound.Text = sound.Path & ".missing"
+                                  options.cmdTest.PerformClick()
                                   options.txtCustomSound.Text = sound.Path
                                   options.cmdTest.PerformClick()
                                   options.cmdCancel.PerformClick()
                               End Sub)
-        Assert.Equal({"Options", "Please select a wav-file"}, messages)
+        Assert.Equal({"Options", "Please select a wav-file", $"ElraVan.FolderMonitor.Persistance.frmOptions.cmdTest_Click: Could not find file ""{sound.Path}.missing"""}, messages)
         Assert.True(sound.Played())
         program.Close()
     End Sub

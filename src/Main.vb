@@ -121,7 +121,11 @@ Public Class Main
             ' /? or /H ends the process before the single-instance check, so help works while
             ' another instance is running.
             If _argumentHandler.Contains("?") OrElse _argumentHandler.Contains("H") Then
-                ShowAboutBox(New frmMain(Me, _specifiedLogFile, _quotePathInLog))
+                Dim lHelpOwner As New frmMain(Me, _specifiedLogFile, _quotePathInLog)
+                ShowAboutBox(lHelpOwner)
+                ' Its tray icon is hidden before End, as Exit hides it: the process does not
+                ' always end while one is visible.
+                lHelpOwner.iconNotify.Visible = False
                 End
             End If
 

@@ -5,11 +5,17 @@ Imports ElraVan.Common
 ''' </summary>
 Public Class MenuTests
     <Fact>
-    Public Sub AboutListsTheUsageAndTheActiveConfigAndLogFiles()
+    Public Sub AboutListsTheUsageAndTheActiveConfigAndLogFilesUnderTheRunningVersion()
         Dim program As New Program(Quiet)
         Dim text As String = Nothing
-        Answer(Sub() program.Form.mnuSysTrayAbout.PerformClick(), Sub(dialog) text = CType(dialog, frmAbout).txtInformation.Text)
+        Dim product As String = Nothing
+        Answer(Sub() program.Form.mnuSysTrayAbout.PerformClick(),
+               Sub(dialog)
+                   text = CType(dialog, frmAbout).txtInformation.Text
+                   product = CType(dialog, frmAbout).lblProduct.Text
+               End Sub)
 
+        Assert.Equal($"FolderMonitor V{GetType(frmMain).Assembly.GetName().Version.ToString(3)}", product)
         Assert.StartsWith("ElraVanFolderMonitor [/ConfigFile:", text)
         Assert.Contains("/AllowMultipleInstances" & vbTab & "Allow multiple instances", text)
         Assert.Contains($"Active config file: {program.ConfigFile}{vbCrLf}Active log file: {program.Form.ActiveLogfile}", text)

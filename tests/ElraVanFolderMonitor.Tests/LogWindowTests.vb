@@ -7,8 +7,8 @@ Public Class LogWindowTests
         Dim program As New Program("VisibleNotificationType=""LogWindow"" SoundType=""SoundTypeNoSound"" StopScreensaver=""False""")
         Dim window = program.LogWindow
         Dim rows = window.lvwNotifications.Items
-        File.WriteAllText(Path.Combine(program.Watched, "b.txt"), "b")
-        File.WriteAllText(Path.Combine(program.Watched, "a.txt"), "a")
+        File.Create(Path.Combine(program.Watched, "b.txt")).Dispose()
+        File.Create(Path.Combine(program.Watched, "a.txt")).Dispose()
         Assert.True(Pump(Function() rows.Count = 2))
 
         ClickColumn(window.lvwNotifications, 2)

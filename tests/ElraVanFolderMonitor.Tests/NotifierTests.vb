@@ -53,7 +53,8 @@ Public Class NotifierTests
     Public Sub AnEventPlaysTheCustomSoundChosenInOptions()
         Dim sound As New WavPipe
         Dim program As New Program($"VisibleNotificationType=""NoVisibleNotification"" SoundType=""SoundTypeCustomSound"" CustomSound=""{sound.Path}"" StopScreensaver=""False""")
-        File.WriteAllText(Path.Combine(program.Watched, "a.txt"), "a")
+        ' An empty file makes one event only, so the pipe is read once (see WatchTests).
+        File.Create(Path.Combine(program.Watched, "a.txt")).Dispose()
         Assert.True(sound.Played())
         program.Close()
     End Sub

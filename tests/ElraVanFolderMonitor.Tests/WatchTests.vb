@@ -13,7 +13,9 @@ Public Class WatchTests
         Dim program As New Program(LogWindowOnly)
         Dim subfolder = program.Subfolder
         Dim rows = program.LogWindow.lvwNotifications.Items
-        File.WriteAllText(Path.Combine(subfolder, "a.txt"), "a")
+        ' An empty file: Mono handles a watcher's events in parallel, and a write's Modified can pass
+        ' before its Created, which then counts as a repeat.
+        File.Create(Path.Combine(subfolder, "a.txt")).Dispose()
 
         Assert.True(Pump(Function() rows.Cast(Of ListViewItem).Any(Function(x) Row(x) = $"{subfolder}|a.txt||Created")))
         Assert.True(program.LogWindow.Visible)
@@ -27,6 +29,8 @@ Public Class WatchTests
         File.WriteAllText(Path.Combine(program.Watched, "a.txt"), "a")
         File.WriteAllText(Path.Combine(program.Watched, "b.log"), "b")
         File.WriteAllText(Path.Combine(program.Watched, "skip.txt"), "c")
+        ' The repeat comes after the first is shown, as Mono handles a watcher's events in parallel.
+        Pump(Function() rows.Count > 0)
         File.AppendAllText(Path.Combine(program.Watched, "a.txt"), "again")
         Pump(Function() False, 3)
 

@@ -7,7 +7,9 @@ Public Class LogWindowTests
         Dim program As New Program("VisibleNotificationType=""LogWindow"" SoundType=""SoundTypeNoSound"" StopScreensaver=""False""")
         Dim window = program.LogWindow
         Dim rows = window.lvwNotifications.Items
+        ' One after the other, as Mono handles a watcher's events in parallel: a.txt is the last event.
         File.Create(Path.Combine(program.Watched, "b.txt")).Dispose()
+        Assert.True(Pump(Function() rows.Count = 1))
         File.Create(Path.Combine(program.Watched, "a.txt")).Dispose()
         Assert.True(Pump(Function() rows.Count = 2))
 

@@ -270,8 +270,11 @@ Friend Class FileUtilities
                     ElseIf encoding Is System.Text.Encoding.UTF8 Then
                         offset = 3
                     End If
-                    br.ReadBytes(offset)
-                    buffer = br.ReadBytes(CInt(Me.GetFileSize(fileName) - offset))
+                    ' The first bytes are skipped only when they are the byte order mark.
+                    If Not br.ReadBytes(offset).SequenceEqual(encoding.GetPreamble()) Then
+                        filestr.Position = 0
+                    End If
+                    buffer = br.ReadBytes(CInt(Me.GetFileSize(fileName) - filestr.Position))
                 End Using
             End Using
 
@@ -330,7 +333,7 @@ Friend Class FileUtilities
         Dim unicode As System.Text.UnicodeEncoding = New System.Text.UnicodeEncoding(False, False)
         Dim utf8Encoding As System.Text.UTF8Encoding = New System.Text.UTF8Encoding
         Dim utf7 As System.Text.UTF7Encoding = New System.Text.UTF7Encoding()
-        Dim iso8859_1 As System.Text.Encoding = System.Text.Encoding.GetEncoding(437)
+        Dim iso8859_1 As System.Text.Encoding = System.Text.Encoding.GetEncoding(28591)
         Dim properAscii As String = ascii.GetString(buffer)
         Dim properUnicode As String = unicode.GetString(buffer)
         Dim properUtf7 As String = utf7.GetString(buffer)
@@ -796,8 +799,10 @@ Friend Class FileUtilities
                 Dim bytesRead As Integer = 1
                 While bytesRead > 0
                     bytesRead = fs1.Read(buffer1, 0, 524288)
-                    bytesRead = fs2.Read(buffer2, 0, 524288)
-                    For x As Integer = 0 To bytesRead
+                    If Not fs2.Read(buffer2, 0, 524288) = bytesRead Then
+                        Return False
+                    End If
+                    For x As Integer = 0 To bytesRead - 1
                         If Not buffer1(x) = buffer2(x) Then
                             Return False
                         End If
@@ -846,6 +851,7 @@ Friend Class FileUtilities
             Return True
 
         Catch ex As System.Exception
+            Me.SetLastError(ex)
             Return False
         End Try
     End Function

@@ -1,0 +1,21 @@
+Imports ElraVan.Common
+
+''' <summary>
+''' The log file's writer, and the file helpers beside it.
+''' </summary>
+Public Class LogFileTests
+    <Fact>
+    Public Sub FilesCompareOnEveryByteAndTextIsReadInItsOwnEncoding()
+        Dim folder = NewFolder()
+        Dim write = Function(name As String, bytes As Byte()) As String
+                        IO.File.WriteAllBytes(Path.Combine(folder, name), bytes)
+                        Return Path.Combine(folder, name)
+                    End Function
+        Assert.False(FileUtilities.AreFilesExactDuplicates(write("zero", {1, 2, 0}), write("short", {1, 2})))
+
+        Dim utilities As New FileUtilities
+        Assert.Equal("abc", utilities.GetFileString(write("plain", {97, 98, 99}), Text.Encoding.UTF8))
+        Assert.Equal("abc", utilities.GetFileString(write("bom", {&HEF, &HBB, &HBF, 97, 98, 99}), Text.Encoding.UTF8))
+        Assert.Equal("café", utilities.GetFileStringBestGuessEncoding(write("latin", {99, 97, 102, &HE9})).FileContent)
+    End Sub
+End Class

@@ -1,9 +1,30 @@
+Imports System.Reflection
 Imports ElraVan.Common
 
 ''' <summary>
 ''' The log file's writer, and the file helpers beside it.
 ''' </summary>
 Public Class LogFileTests
+    <Fact>
+    Public Sub AnEntryThatCannotBeWrittenWaitsForTheFileAndIsDroppedAfterItsRetries()
+        Dim file = Path.Combine(NewFolder(), "log.txt")
+        Directory.CreateDirectory(file)
+        Dim logger As New Logger(file, False, False, False)
+        Dim flush = Sub() GetType(Logger).GetMethod("FlushLogData", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(logger, Nothing)
+        logger.AddEntry("first")
+        flush()
+        flush()
+        flush()
+        logger.AddEntry("second")
+        flush()
+        Assert.Equal(1, GetField(Of IList)(logger, "_logEntries").Count)
+
+        Directory.Delete(file)
+        flush()
+        Assert.Equal({"second"}, IO.File.ReadAllLines(file))
+        logger.Dispose()
+    End Sub
+
     <Fact>
     Public Sub FilesCompareOnEveryByteAndTextIsReadInItsOwnEncoding()
         Dim folder = NewFolder()

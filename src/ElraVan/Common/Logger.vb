@@ -150,6 +150,7 @@ Namespace Global.ElraVan.Common
         ''' </summary>
         Private Function CreateLogThread() As Boolean
             Try
+                _stopLogging = False
                 Dim t As New Threading.Thread(AddressOf LogWriter)
                 ' A background thread does not keep the process alive. Entries added since the
                 ' last flush reach the file only if Dispose is called before exit.
@@ -266,7 +267,6 @@ Namespace Global.ElraVan.Common
         ''' </summary>
         Private Sub LogWriter()
             Try
-                _stopLogging = False
                 ' Entries are written at most every cMillisecondsBetweenFlushes (10 seconds). The
                 ' stop flag is checked only between sleeps and flushes.
                 While Not _stopLogging
@@ -297,8 +297,15 @@ Namespace Global.ElraVan.Common
                         ' May be new logfile
                         SetLogFileName()
 
-                        ' Write to logfile
-                        Using sw As StreamWriter = File.AppendText(_path)
+                        ' Write to logfile. A file that can't be opened leaves sw Nothing, and the
+                        ' flush still counts as an attempt for each entry.
+                        Dim sw As StreamWriter = Nothing
+                        Try
+                            sw = File.AppendText(_path)
+                        Catch ex As Exception
+                            Logger.WriteToEventLog($"{MyBase.GetType.FullName}.{MethodInfo.GetCurrentMethod.Name}: {ex.Message}")
+                        End Try
+                        Using sw
                             ' Entries already marked Logged are skipped here, because a flush that
                             ' throws partway leaves the list in place and the next flush walks it
                             ' again.
@@ -321,6 +328,7 @@ Namespace Global.ElraVan.Common
                                             Continue For
                                         End If
 
+                                        If sw Is Nothing Then Continue For
                                         sw.WriteLine(.EntryText)
                                         .Logged = True
                                     End If
@@ -329,14 +337,14 @@ Namespace Global.ElraVan.Common
                         End Using
 
                         ' Warning
-                        If _logEntries.Count >= cWarningNumberItems Then
+                        If sw IsNot Nothing AndAlso _logEntries.Count >= cWarningNumberItems Then
                             ' The count includes entries that were dropped after too many retries,
                             ' not only those actually written.
                             Logger.WriteToEventLog($"{MyBase.GetType.FullName}.{MethodInfo.GetCurrentMethod.Name}: '{_logEntries.Count}' entrys written to '{_path}'!", EventLogEntryType.Information)
                         End If
 
-                        ' Clear file entries
-                        _logEntries = New List(Of LogEntry)
+                        ' Clear the written and dropped entries
+                        _logEntries.RemoveAll(Function(entry) entry.Logged)
                     End If
                 End SyncLock
             Catch ex As Exception

@@ -38,6 +38,7 @@ Public Class MonitorSettings
             Argument = .Argument
             Description = .Description
             Delay = .Delay
+            UseShellExecute = .UseShellExecute
             RegExInclude = .RegExInclude
             RegExExclude = .RegExExclude
         End With

@@ -23,7 +23,7 @@ Public Class PersistenceTests
     Public Sub OldGlobalAttributesAreTheMonitorsDefaultsAndASavedListLoadsTheSame()
         Dim folder = NewFolder()
         Dim file = Path.Combine(folder, "FolderMonitor.xml")
-        IO.File.WriteAllText(file, $"<FolderMonitor><Settings SoundType=""SoundTypeBeep"" Created=""False"" EventTimeout=""7"" Command=""touch"" />" &
+        IO.File.WriteAllText(file, $"<FolderMonitor><Settings SoundType=""SoundTypeBeep"" Created=""False"" EventTimeout=""7"" Command=""touch"" UseShellExecute=""False"" />" &
                                    $"<Monitors><Monitor Path=""{folder}"" IncludeSubdirectories=""False"" /><Monitor Path=""{folder}""><Settings Created=""True"" EventTimeout=""-1"" Description=""Own"" /></Monitor></Monitors></FolderMonitor>")
         Using logger As New InfoLogger(Path.Combine(folder, "log.txt"))
             Dim monitoring = Repository(file, logger).GetAll()
@@ -34,6 +34,7 @@ Public Class PersistenceTests
             Assert.Equal({False, True}, monitors.Select(Function(x) x.MonitorSettings.Created))
             Assert.Equal({7, 7}, monitors.Select(Function(x) x.MonitorSettings.EventTimeOut))
             Assert.Equal({"touch", "touch"}, monitors.Select(Function(x) x.MonitorSettings.Command))
+            Assert.Equal({False, False}, monitors.Select(Function(x) x.MonitorSettings.UseShellExecute))
             Assert.Equal({"", "Own"}, monitors.Select(Function(x) x.Description))
 
             Repository(file, logger).Save(monitoring)

@@ -35,9 +35,10 @@ Public Partial Class frmDisplayNotification
 
     Private Sub frmDisplayNotification_FormClosing(sender As Object, e As Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         SyncLock lvwNotifications
-            ' Cancelling the close keeps the form alive, so later events can reuse it. Closing
-            ' only clears the rows, stops the timer and hides it.
-            e.Cancel = True
+            ' Cancelling a user's close keeps the form alive, so later events can reuse it. Closing
+            ' only clears the rows, stops the timer and hides it. Application exit and Windows
+            ' shutdown close it.
+            e.Cancel = (e.CloseReason = CloseReason.UserClosing)
             lvwNotifications.Items.Clear()
             mTimer.Stop()
             Me.Hide()
@@ -183,18 +184,18 @@ Public Partial Class frmDisplayNotification
     Private Sub lvwNotifications_ColumnClick(sender As Object, e As ColumnClickEventArgs) Handles lvwNotifications.ColumnClick
         Try
             ' The first click on a column sorts ascending and the second sorts descending, then
-            ' the toggle resets. Because this starts at 0, the very first click on column 0 sorts
-            ' descending.
-            Static sSortIndex As Integer = 0
+            ' the toggle resets.
+            Static sSortIndex As Integer = -1
             Me.Cursor = Cursors.WaitCursor
 
             Dim lSorter As Common.ListViewSorter
+            ' The Date column is compared as dates, the others as text.
+            Dim lSortType As Common.ListViewSorter.SortType = If(e.Column = 0, Common.ListViewSorter.SortType.StDate, Common.ListViewSorter.SortType.StString)
             If sSortIndex = e.Column Then
-                ' Every column, Date included, is compared as text.
-                lSorter = New Common.ListViewSorter(e.Column, Common.ListViewSorter.SortOrder.SoDescending, Common.ListViewSorter.SortType.StString)
+                lSorter = New Common.ListViewSorter(e.Column, Common.ListViewSorter.SortOrder.SoDescending, lSortType)
                 sSortIndex = -1
             Else
-                lSorter = New Common.ListViewSorter(e.Column, Common.ListViewSorter.SortOrder.SoAscending, Common.ListViewSorter.SortType.StString)
+                lSorter = New Common.ListViewSorter(e.Column, Common.ListViewSorter.SortOrder.SoAscending, lSortType)
                 sSortIndex = e.Column
             End If
             ' Assigning a sorter makes the ListView sort its items immediately.

@@ -29,6 +29,13 @@ Public Class LogWindowTests
         program.Form.mnuSysTrayDisplayLastEvent.PerformClick()
         Assert.True(window.Visible)
         Assert.Equal("a.txt", rows.Cast(Of ListViewItem).Single().SubItems(2).Text)
+
+        ' A user's close hides it; the application's exit closes it.
+        For Each reason In {CloseReason.UserClosing, CloseReason.ApplicationExitCall}
+            Dim closing As New FormClosingEventArgs(reason, False)
+            GetType(Form).GetMethod("OnFormClosing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(window, {closing})
+            Assert.Equal(reason = CloseReason.UserClosing, closing.Cancel)
+        Next
         program.Close()
     End Sub
 End Class

@@ -734,7 +734,7 @@ Public Class frmMain
             ' Static keeps the last sorted column between clicks. For example, a click on column 2
             ' sorts ascending and stores 2; a second click on it sorts descending and stores -1; a
             ' third click sorts ascending again.
-            Static sColumn As Integer
+            Static sColumn As Integer = -1
             Cursor = Cursors.WaitCursor
 
             Dim lSorter As ListViewSorter

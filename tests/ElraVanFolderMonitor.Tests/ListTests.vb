@@ -100,11 +100,10 @@ Public Class ListTests
         Assert.True(Pump(Function() OpenedPaths().Contains(program.Watched)))
 
         Dim byPath = {program.Watched, other}.OrderBy(Function(x) x, StringComparer.CurrentCulture).ToArray()
-        ' The remembered column starts at 0, so the first click there sorts descending.
-        ClickColumn(program.Form.lvwMonitors, 0)
-        Assert.Equal(byPath.Reverse(), ListedPaths(program))
         ClickColumn(program.Form.lvwMonitors, 0)
         Assert.Equal(byPath, ListedPaths(program))
+        ClickColumn(program.Form.lvwMonitors, 0)
+        Assert.Equal(byPath.Reverse(), ListedPaths(program))
 
         program.SelectWatched()
         program.Form.mnuMonitorsRemove.PerformClick()

@@ -162,18 +162,19 @@ Partial Public Class frmOptions
 
     Private Sub cmdCustomSound_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCustomSound.Click
 
-        Dim lDialog As New OpenFileDialog
-        Dim lFilename As String
+        Using lDialog As New OpenFileDialog
+            Dim lFilename As String
 
-        lDialog.ValidateNames = True
-        ' Only an existing file can be returned. No filter is set, so any file type can be picked.
-        lDialog.CheckFileExists = True
-        lDialog.Multiselect = False
+            lDialog.ValidateNames = True
+            ' Only an existing file can be returned. No filter is set, so any file type can be picked.
+            lDialog.CheckFileExists = True
+            lDialog.Multiselect = False
 
-        If lDialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-            lFilename = lDialog.FileName
-            txtCustomSound.Text = lFilename
-        End If
+            If lDialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                lFilename = lDialog.FileName
+                txtCustomSound.Text = lFilename
+            End If
+        End Using
 
     End Sub
 

@@ -117,15 +117,16 @@ Public Class frmOptions
     ''' Click handler for custom sound select button
     ''' </summary>
     Private Sub cmdCustomSound_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCustomSound.Click
-        Dim lOpenFileDialog As New OpenFileDialog
-        lOpenFileDialog.ValidateNames = True
-        lOpenFileDialog.CheckFileExists = True
-        lOpenFileDialog.Multiselect = False
-        ' On Cancel the previous path stays in the text box.
-        If lOpenFileDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            Dim path As String = lOpenFileDialog.FileName
-            Me.txtCustomSound.Text = path
-        End If
+        Using lOpenFileDialog As New OpenFileDialog
+            lOpenFileDialog.ValidateNames = True
+            lOpenFileDialog.CheckFileExists = True
+            lOpenFileDialog.Multiselect = False
+            ' On Cancel the previous path stays in the text box.
+            If lOpenFileDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                Dim path As String = lOpenFileDialog.FileName
+                Me.txtCustomSound.Text = path
+            End If
+        End Using
     End Sub
 
     ''' <summary>

@@ -283,8 +283,11 @@ Public Class MonitoringXMLRepository
         Dim lFile As String = SettingsLocation
         ' Creates or overwrites the file, written as UTF-8.
         Dim lWriter As New XmlTextWriter(lFile, Encoding.UTF8)
-        lXMLDoc.Save(lWriter)
-        lWriter.Close()
+        Try
+            lXMLDoc.Save(lWriter)
+        Finally
+            lWriter.Close()
+        End Try
 
         lXMLDoc.RemoveAll()
     End Sub

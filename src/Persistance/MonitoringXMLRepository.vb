@@ -326,8 +326,11 @@ Namespace Persistance
             xtwSettings.Indentation = 1
             xtwSettings.IndentChar = Chr(9)
 
-            xmlDocument.Save(xtwSettings)													' save the xml document in the xmltextwriter
-            xtwSettings.Close()
+            Try
+                xmlDocument.Save(xtwSettings)													' save the xml document in the xmltextwriter
+            Finally
+                xtwSettings.Close()
+            End Try
             xmlDocument.RemoveAll()
 
 

@@ -81,8 +81,8 @@ Public Class Main
 
     ''' <summary>
     ''' The order matters. Help is shown after config and log values are read so it can list
-    ''' them, and the single-instance check comes last. Any exception is swallowed, leaving
-    ''' later values at their defaults.
+    ''' them, and the single-instance check comes last. Any exception is shown, leaving later
+    ''' values at their defaults.
     ''' </summary>
     Private Sub ProcessCommandLine()
         Try
@@ -133,6 +133,7 @@ Public Class Main
                 TerminateIfPreviousInstanceExists()
             End If
         Catch ex As Exception
+            MsgBox(String.Format("{0}.{1}: {2}", Me.GetType.FullName, MethodBase.GetCurrentMethod().Name, ex.Message))
         End Try
     End Sub
 

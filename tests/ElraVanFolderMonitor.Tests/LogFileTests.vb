@@ -26,7 +26,7 @@ Public Class LogFileTests
     End Sub
 
     <Fact>
-    Public Sub FilesCompareOnEveryByteAndTextIsReadInItsOwnEncoding()
+    Public Sub FilesCompareOnEveryByteAndTextIsReadAndWrittenInItsOwnEncoding()
         Dim folder = NewFolder()
         Dim write = Function(name As String, bytes As Byte()) As String
                         IO.File.WriteAllBytes(Path.Combine(folder, name), bytes)
@@ -38,5 +38,10 @@ Public Class LogFileTests
         Assert.Equal("abc", utilities.GetFileString(write("plain", {97, 98, 99}), Text.Encoding.UTF8))
         Assert.Equal("abc", utilities.GetFileString(write("bom", {&HEF, &HBB, &HBF, 97, 98, 99}), Text.Encoding.UTF8))
         Assert.Equal("café", utilities.GetFileStringBestGuessEncoding(write("latin", {99, 97, 102, &HE9})).FileContent)
+        For Each encoding In {Text.Encoding.UTF8, Text.Encoding.Unicode}
+            Dim written = Path.Combine(folder, encoding.WebName)
+            utilities.WriteFileString(written, "abc", encoding, True)
+            Assert.Equal(encoding.GetPreamble().Concat(encoding.GetBytes("abc")), IO.File.ReadAllBytes(written))
+        Next
     End Sub
 End Class

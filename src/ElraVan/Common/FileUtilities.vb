@@ -667,8 +667,8 @@ Friend Class FileUtilities
         Try
             Me.ClearLastError()
             If encoding Is System.Text.Encoding.UTF8 Then
-                encoding = New System.Text.UTF8Encoding(False)
-            ElseIf usesBom Then
+                encoding = New System.Text.UTF8Encoding(usesBom)
+            ElseIf Not usesBom Then
                 If encoding Is System.Text.Encoding.BigEndianUnicode Then
                     encoding = New System.Text.UnicodeEncoding(True, False)
                 ElseIf encoding Is System.Text.Encoding.Unicode Then

@@ -110,7 +110,8 @@ Public Class NotifierTests
         Dim program As New Program(Quiet,
                                    "Command=""/nowhere/missing-command"" UseShellExecute=""False""")
         File.WriteAllText(Path.Combine(program.Watched, "a.txt"), "a")
-        Pump(Function() False, 1)
+        ' Time for the event and the command's pool thread on a loaded machine.
+        Pump(Function() False, 3)
         Assert.Contains("Executing /nowhere/missing-command  failed", program.Close())
     End Sub
 

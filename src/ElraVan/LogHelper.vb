@@ -1,11 +1,11 @@
 Imports ElraVan.FolderMonitor
 Namespace Global.ElraVan
-    Public Class LogHelper ' MON-1
+    Public Class LogHelper
         ''' <summary>
         ''' When wrapInQuotes is set, C:\a b becomes "C:\a b". Quotes inside the path are left as
         ''' is.
         ''' </summary>
-        Public Shared Function OptionallyQuotePath(path As String, wrapInQuotes As Boolean) As String ' MON-1
+        Public Shared Function OptionallyQuotePath(path As String, wrapInQuotes As Boolean) As String
             If wrapInQuotes Then
                 Return """" & path & """"
             Else

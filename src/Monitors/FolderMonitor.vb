@@ -23,12 +23,12 @@ Namespace Monitors
         Private _isActive As Boolean = False
         Private ReadOnly _displayStatus As IDisplayStatus
         Private ReadOnly _logger As Log.ILogger
-        Private ReadOnly _quotePathInLog As Boolean ' MON-1
+        Private ReadOnly _quotePathInLog As Boolean
 
         Public Sub New(notifyer As INotifier, displayStatus As IDisplayStatus,
                        logger As Log.ILogger, path As String,
                        includeSubdirectories As Boolean, monitorSettings As MonitorSettings,
-                       eventFilter As Filters.EventFilter, quotePathInLog As Boolean) ' MON-1
+                       eventFilter As Filters.EventFilter, quotePathInLog As Boolean)
             _notifier = notifyer
             _displayStatus = displayStatus
             _logger = logger
@@ -51,21 +51,21 @@ Namespace Monitors
         Private Sub Watcher_Changed(sender As Object, e As System.IO.FileSystemEventArgs) Handles Watcher.Changed
             ' Logging comes before the settings check, so the log also holds events that are never
             ' shown.
-            Me.Log($"{LogHelper.OptionallyQuotePath(e.FullPath, _quotePathInLog)} modified") ' MON-1
+            Me.Log($"{LogHelper.OptionallyQuotePath(e.FullPath, _quotePathInLog)} modified")
             If _monitorSettings.Changed Then
                 DisplayEvent(e.FullPath, CModified)
             End If
         End Sub
 
         Private Sub Watcher_Created(sender As Object, e As System.IO.FileSystemEventArgs) Handles Watcher.Created
-            Me.Log($"{LogHelper.OptionallyQuotePath(e.FullPath, _quotePathInLog)} created") ' MON-1
+            Me.Log($"{LogHelper.OptionallyQuotePath(e.FullPath, _quotePathInLog)} created")
             If _monitorSettings.Created Then
                 DisplayEvent(e.FullPath, CCreated)
             End If
         End Sub
 
         Private Sub Watcher_Deleted(sender As Object, e As System.IO.FileSystemEventArgs) Handles Watcher.Deleted
-            Me.Log($"{LogHelper.OptionallyQuotePath(e.FullPath, _quotePathInLog)} deleted") ' MON-1
+            Me.Log($"{LogHelper.OptionallyQuotePath(e.FullPath, _quotePathInLog)} deleted")
             If _monitorSettings.Deleted Then
                 DisplayEvent(e.FullPath, CDeleted)
             End If
@@ -78,7 +78,7 @@ Namespace Monitors
         End Sub
 
         Private Sub Watcher_Renamed(sender As Object, e As System.IO.RenamedEventArgs) Handles Watcher.Renamed
-            Me.Log($"{LogHelper.OptionallyQuotePath(e.OldFullPath, _quotePathInLog)} renamed to {LogHelper.OptionallyQuotePath(e.FullPath, _quotePathInLog)}") ' MON-1
+            Me.Log($"{LogHelper.OptionallyQuotePath(e.OldFullPath, _quotePathInLog)} renamed to {LogHelper.OptionallyQuotePath(e.FullPath, _quotePathInLog)}")
             If _monitorSettings.Renamed Then
                 DisplayEvent(e.OldFullPath, e.FullPath, CRenamed)
             End If
@@ -137,10 +137,10 @@ Namespace Monitors
                     .EnableRaisingEvents = True
                 }
                 _isActive = True
-                Me.Log($"{LogHelper.OptionallyQuotePath(_path, _quotePathInLog)} activated") ' MON-1
+                Me.Log($"{LogHelper.OptionallyQuotePath(_path, _quotePathInLog)} activated")
             Catch ex As Exception
                 _isActive = False
-                Me.Log($"Activation failed for {LogHelper.OptionallyQuotePath(_path, _quotePathInLog)}: {ex.Message}") ' MON-1
+                Me.Log($"Activation failed for {LogHelper.OptionallyQuotePath(_path, _quotePathInLog)}: {ex.Message}")
             Finally
                 ' Status is reported whether activation succeeded or failed.
                 _displayStatus.StatusChanged(Me)
@@ -159,9 +159,9 @@ Namespace Monitors
                     ' again with no watcher.
                     Watcher = Nothing
                 End If
-                Me.Log($"{LogHelper.OptionallyQuotePath(_path, _quotePathInLog)} deactivated") ' MON-1
+                Me.Log($"{LogHelper.OptionallyQuotePath(_path, _quotePathInLog)} deactivated")
             Catch ex As Exception
-                Me.Log($"Deactivation failed for {LogHelper.OptionallyQuotePath(_path, _quotePathInLog)}: {ex.Message}") ' MON-1
+                Me.Log($"Deactivation failed for {LogHelper.OptionallyQuotePath(_path, _quotePathInLog)}: {ex.Message}")
             Finally
                 _displayStatus.StatusChanged(Me)
             End Try

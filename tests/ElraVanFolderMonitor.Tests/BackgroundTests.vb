@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 18: the background check deactivates a monitor whose folder is gone and activates it again once
+''' The background check deactivates a monitor whose folder is gone and activates it again once
 ''' the folder is back.
 ''' </summary>
 Public Class BackgroundTests

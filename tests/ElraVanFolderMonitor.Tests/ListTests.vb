@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 ''' <summary>
-''' Jobs 10, 12 and 13: adding monitors, their options and the list menu, each change saved.
+''' Adding monitors, their options and the list menu, each change saved.
 ''' </summary>
 Public Class ListTests
     ''' <summary>

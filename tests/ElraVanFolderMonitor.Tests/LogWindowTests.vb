@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 4 and 9: the log window's Open, Close and sort, and Display last event.
+''' The log window's Open, Close and sort, and Display last event.
 ''' </summary>
 Public Class LogWindowTests
     <Fact>

@@ -1,7 +1,7 @@
 Imports ElraVan.Common
 
 ''' <summary>
-''' Jobs 2, 11, 15, 16 and 19: the about box, Options, run at logon, the log file and the main window.
+''' The about box, Options, run at logon, the log file and the main window.
 ''' </summary>
 Public Class MenuTests
     <Fact>

@@ -1,7 +1,7 @@
 Imports ElraVan.FolderMonitor.Notification
 
 ''' <summary>
-''' Jobs 5 to 8: the balloon, the sound, the command and the screensaver.
+''' The balloon, the sound, the command and the screensaver.
 ''' </summary>
 Public Class NotifierTests
     <Fact>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 1, 2 and 17: the program run as a user runs it, under Mono on this display, with the tray
+''' The program run as a user runs it, under Mono on this display, with the tray
 ''' (trayer) and clicks and keys (xdotool); and the switches as Main reads them.
 ''' </summary>
 Public Class StartTests

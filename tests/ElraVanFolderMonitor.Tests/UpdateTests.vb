@@ -2,7 +2,7 @@ Imports System.Net
 Imports ElraVan.Common
 
 ''' <summary>
-''' Job 14: the version check against a stand-in update server on 127.0.0.1 (VersionCheckUrl in this
+''' The version check against a stand-in update server on 127.0.0.1 (VersionCheckUrl in this
 ''' project's App.config), and the monthly flag kept in the registry.
 ''' </summary>
 Public Class UpdateTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 3 and 4: file events reach the notifiers as frmMain joins them, and the log window shows them.
+''' File events reach the notifiers as frmMain joins them, and the log window shows them.
 ''' </summary>
 Public Class WatchTests
     Private Const LogWindowOnly As String = "VisibleNotificationType=""LogWindow"" SoundType=""SoundTypeNoSound"" StopScreensaver=""False"""

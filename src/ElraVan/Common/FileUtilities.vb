@@ -191,7 +191,7 @@ Friend Class FileUtilities
             Me.ClearLastError()
             Dim buffer() As Byte = New Byte(4) {}
             Using fs As New System.IO.FileStream(fileName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
-                fs.Read(buffer, 0, System.Convert.ToInt32(4))
+                fs.Read(buffer, 0, 4)
             End Using
             If buffer(0) = &HEF AndAlso buffer(1) = &HBB AndAlso buffer(2) = &HBF Then
                 Return System.Text.Encoding.UTF8
@@ -401,7 +401,7 @@ Friend Class FileUtilities
             Me.ClearLastError()
             Using filestr As System.IO.FileStream = System.IO.File.Open(fileName, System.IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
                 filestr.Position = Me.GetFileSize(fileName) - length
-                filestr.Read(mBytes, 0, CInt(length))
+                filestr.Read(mBytes, 0, length)
             End Using
 
             Return encoding.GetString(mBytes)
@@ -417,7 +417,7 @@ Friend Class FileUtilities
         Try
             Me.ClearLastError()
             Using filestr As System.IO.FileStream = System.IO.File.Open(fileName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
-                filestr.Read(mBytes, 0, CInt(length))
+                filestr.Read(mBytes, 0, length)
             End Using
             Return encoding.GetString(mBytes)
         Catch ex As System.Exception

@@ -30,11 +30,11 @@ Namespace Global.ElraVan.Common
         Private ReadOnly _logName As String
         Private ReadOnly _addDateToFileName As Boolean
         Private ReadOnly _addTimeStamp As Boolean
-        Private ReadOnly _addSeparatorLine As Boolean = Boolean.FalseString
+        Private ReadOnly _addSeparatorLine As Boolean = False
         Private ReadOnly _logExt As String
         Private _lastLogDate As DateTime
         Private _path As String
-        Private _stopLogging As Boolean = Boolean.FalseString
+        Private _stopLogging As Boolean = False
 
         ''' <summary> Get active logfile path </summary>
         Public ReadOnly Property ActiveLogfile As String
@@ -384,7 +384,7 @@ Namespace Global.ElraVan.Common
             ' Class variables
             Private _retries As Integer = 0
             Private _EntryText As String = String.Empty
-            Private _Logged As Boolean = Boolean.FalseString
+            Private _Logged As Boolean = False
 
             ''' <summary>
             ''' Create instance of Logentry class

@@ -2,7 +2,6 @@ Imports ElraVan.Common
 Imports ElraVan.Common.ProcessUtilities
 Imports ElraVan.FolderMonitor.Background
 Imports ElraVan.FolderMonitor.Commands
-Imports ElraVan.FolderMonitor.Formatters
 Imports ElraVan.FolderMonitor.Log
 Imports ElraVan.FolderMonitor.Monitors
 Imports ElraVan.FolderMonitor.Notification
@@ -579,10 +578,8 @@ Public Class frmMain
             Return Nothing
         End If
 
-        Dim lSelectedItem = lvwMonitors.SelectedItems(0).Tag
-
         ' The Tag always holds the IMonitor stored by AddListViewRow.
-        Return CType(lSelectedItem, IMonitor)
+        Return CType(lvwMonitors.SelectedItems(0).Tag, IMonitor)
     End Function
 
     Private Sub mnuMonitorsAddFolder_Click(sender As Object, e As EventArgs) Handles mnuMonitorsAddFolder.Click
@@ -658,8 +655,6 @@ Public Class frmMain
             If pMonitors Is Nothing Then
                 Exit Sub
             End If
-
-            Dim lFormatter = New FolderMonitorFormatter()
 
             InitListView(lvwMonitors)
 

@@ -65,7 +65,6 @@ Namespace Persistance
 		Private ReadOnly _quotePathInLog As Boolean
 
 		Public Sub New(ByVal notifier As INotifier, ByVal displayStatus As IDisplayStatus, ByVal logger As ILogger, ByVal settingsLocation As String, ByVal quotePathInLog As Boolean)
-			Call MyBase.New()
 			If notifier Is Nothing Then
 				Throw New ArgumentNullException("notifier")
 			End If
@@ -269,13 +268,12 @@ Namespace Persistance
         ''' </summary>
         Private Function OpenXMLFile() As XmlDocument
             Try
-                Dim settingsXMLUrl As String = SettingsLocation
                 Dim settings As XmlDocument = New XmlDocument
-                Dim file As FileInfo = New FileInfo(settingsXMLUrl)
+                Dim file As FileInfo = New FileInfo(SettingsLocation)
                 If Not file.Exists Then
                     Return New XmlDocument
                 End If
-                settings.Load(settingsXMLUrl)
+                settings.Load(SettingsLocation)
                 Return settings
             Catch ex As Exception
                 MessageBox.Show(String.Format("{0}.{1}: {2}", Me.GetType().FullName, MethodBase.GetCurrentMethod().Name, ex.Message))
@@ -318,13 +316,12 @@ Namespace Persistance
             Next
 
 
-            Dim settingsXMLUrl As String = SettingsLocation								' open an xmltextwriter
             ' Creates or truncates the file at SettingsLocation.
-            Dim xtwSettings As XmlTextWriter = New XmlTextWriter(settingsXMLUrl, Encoding.UTF8)
+            Dim xtwSettings As XmlTextWriter = New XmlTextWriter(SettingsLocation, Encoding.UTF8)
             xtwSettings.Formatting = Formatting.Indented
             ' One tab per nesting level.
             xtwSettings.Indentation = 1
-            xtwSettings.IndentChar = Chr(9)
+            xtwSettings.IndentChar = ControlChars.Tab
 
             Try
                 xmlDocument.Save(xtwSettings)													' save the xml document in the xmltextwriter

@@ -123,8 +123,7 @@ Public Class frmOptions
             lOpenFileDialog.Multiselect = False
             ' On Cancel the previous path stays in the text box.
             If lOpenFileDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                Dim path As String = lOpenFileDialog.FileName
-                Me.txtCustomSound.Text = path
+                Me.txtCustomSound.Text = lOpenFileDialog.FileName
             End If
         End Using
     End Sub

@@ -25,11 +25,11 @@ Namespace Monitors
         Private ReadOnly _logger As Log.ILogger
         Private ReadOnly _quotePathInLog As Boolean
 
-        Public Sub New(notifyer As INotifier, displayStatus As IDisplayStatus,
+        Public Sub New(notifier As INotifier, displayStatus As IDisplayStatus,
                        logger As Log.ILogger, path As String,
                        includeSubdirectories As Boolean, monitorSettings As MonitorSettings,
                        eventFilter As Filters.EventFilter, quotePathInLog As Boolean)
-            _notifier = notifyer
+            _notifier = notifier
             _displayStatus = displayStatus
             _logger = logger
             _path = path

@@ -29,7 +29,7 @@ Public Class frmMonitorOptions
     End Sub
 
     ' ----------------------------------------------------------------------
-    Private Sub frmOptions_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmMonitorOptions_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         ' Init the GUI to saved values
         Me.txtDescription.Text = _monitorSettings.Description

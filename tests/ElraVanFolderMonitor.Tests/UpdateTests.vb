@@ -52,17 +52,20 @@ Public Class UpdateTests
 
     <Fact>
     Public Sub TheMonthlyCheckIsKeptAndSpeaksOfANewerVersionOnceAMonth()
-        Dim program As New Program(Quiet)
-        _latest = "99.0"
         Dim check As New VersionCheck
-        Assert.Empty(Answer(AddressOf check.ScheduleCheckNewVersion))
+        check.SetMonthlyVersionCheck(True)
+        _latest = GetType(frmMain).Assembly.GetName().Version.ToString()
+        Dim program As New Program(Quiet)
+        Assert.True(program.Form.mnuSysTrayCheckForUpdatesEveryMonth.Checked)
+        ' The check at start finds this version up to date and says nothing; it is done once it has
+        ' kept the date, so that it can't speak in among the checks below.
+        Assert.True(Pump(Function() RegUtilities.GetKeyValue(Key, "LastVersionCheck", String.Empty) <> String.Empty))
 
-        program.Form.mnuSysTrayCheckForUpdatesEveryMonth.PerformClick()
-        Assert.True(check.GetMonthlyVersionCheck(False))
-        Assert.Single(Answer(AddressOf check.ScheduleCheckNewVersion))
+        _latest = "99.0"
         Assert.Empty(Answer(AddressOf check.ScheduleCheckNewVersion))
         RegUtilities.SetKeyValue(Key, "LastVersionCheck", Today.AddMonths(-1).ToString("yyyy-MM-dd"))
         Assert.Single(Answer(AddressOf check.ScheduleCheckNewVersion))
+        Assert.Empty(Answer(AddressOf check.ScheduleCheckNewVersion))
 
         program.Form.mnuSysTrayCheckForUpdatesEveryMonth.PerformClick()
         Assert.False(check.GetMonthlyVersionCheck(True))
